@@ -20,6 +20,7 @@ Public Enum enmAenderung
 End Enum
 
 Public Enum enmTypen
+    Nichts = 0
     UKW = 1
     DAB = 2
     DVB = 3
