@@ -17,7 +17,7 @@ Public Class Nicht_UKW
 
         'Diese Merkmale sind für alle Nicht-UKW-Dienste identisch
         kanal = inhalt.Substring(34, 3)
-        Dim iTyp As enmTypen
+        Dim iTyp As enmTypen = If(TypeOf Me Is DAB_Datensatz, enmTypen.DAB, If(TypeOf Me Is DVBT_Datensatz, enmTypen.DVB, enmTypen.ATV))
         Select Case iTyp
             Case enmTypen.DAB
                 modus(0) = inhalt.Substring(92, 1)
