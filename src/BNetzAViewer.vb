@@ -298,6 +298,9 @@ Public Class BNetzAViewer
         Dim oWriter As New StreamReader(sDatei)   ' die angegebene CSV-Datei öffnen.
         Dim sZeile As String = oWriter.ReadLine   'die erste Zeile einlesen
 
+        'Falls Fehlerzeilen auftauchen, erst am Ende eine Messagebox damit anzeigen
+        m_Fehlerzeilen = New List(Of String)
+
         'Sind Daten vorhanden ?
         If sZeile IsNot Nothing Then
             Select Case sZeile.Substring(0, 4)
@@ -326,9 +329,6 @@ Public Class BNetzAViewer
             ' Starts at 1 because the header line was already read. Example: header plus 99 lines
             ' gives 100.
             Dim iMaxZeilen As Integer = 1     'Zeilenanzahl in der Datei bestimmen
-
-            'Falls Fehlerzeilen auftauchen, erst am Ende eine Messagebox damit anzeigen
-            m_Fehlerzeilen = New List(Of String)
 
             ' In VB, comparing a String with = to Nothing is also True for "". So an empty line
             ' ends counting and parsing just like end of file, and later lines are ignored.
