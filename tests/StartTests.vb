@@ -22,4 +22,43 @@ Public Class StartTests
                        End Sub)
     End Sub
 
+    <Fact>
+    Sub Beenden_fragt_bei_gezeigten_Zeilen_und_der_eigene_Standort_gilt_beim_naechsten_Start()
+        Dim sDatei As String = Datei(Satz("TNAR", "Berlin", "89.300"))
+        Sitzung.Starte(Sub(s)
+                           s.Oeffne(sDatei)
+                           s.Viewer.btnAnzeigen.PerformClick()
+                           s.Viewer.tbEigeneBreite.Text = "10E3000"
+                           s.Viewer.tbEigeneLaenge.Text = "51N1500"
+                           s.Antworten.Enqueue(DialogResult.No)
+                           s.Viewer.Close()
+                           Assert.True(s.Viewer.Visible)
+                           s.Antworten.Enqueue(DialogResult.Yes)
+                           s.Viewer.Close()
+                           Assert.False(s.Viewer.Visible)
+                           Assert.Equal({BNetzA_UKW.My.Resources.sBeendenFrage, BNetzA_UKW.My.Resources.sBeendenFrage}, s.Meldungen)
+                       End Sub)
+        Sitzung.Starte(Sub(s)
+                           s.Viewer.Show()
+                           Assert.Equal("10E3000", s.Viewer.tbEigeneBreite.Text)
+                           Assert.Equal("51N1500", s.Viewer.tbEigeneLaenge.Text)
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Sub Unter_1200_Pixeln_rutschen_die_Frequenzfelder_in_die_zweite_Zeile()
+        Sitzung.Starte(Sub(s)
+                           s.Viewer.Show()
+                           s.Viewer.WindowState = FormWindowState.Normal
+                           s.Viewer.Width = 1100
+                           Assert.Equal(New Point(90, 72), s.Viewer.tbQRGVon.Location)
+                           Assert.Equal(New Point(290, 72), s.Viewer.tbQRGBis.Location)
+                           Assert.Equal(99, s.Viewer.ListView1.Top)
+                           s.Viewer.Width = 1200
+                           Assert.Equal(New Point(932, 14), s.Viewer.tbQRGVon.Location)
+                           Assert.Equal(New Point(932, 43), s.Viewer.tbQRGBis.Location)
+                           Assert.Equal(70, s.Viewer.ListView1.Top)
+                       End Sub)
+    End Sub
+
 End Class
