@@ -16,6 +16,7 @@ Public Class AnzeigeTests
             .btnLeeren.PerformClick()
             .tbStandort.Text = "Standortfilter" : .cbLand.SelectedIndex = 0 : .cbBundesland.SelectedIndex = 0
             .tbMaxTage.Text = "" : .tbMaxDistanz.Text = "" : .tbQRGVon.Text = "" : .tbQRGBis.Text = ""
+            .tbEigeneBreite.Text = "09E0000" : .tbEigeneLaenge.Text = "50N0000"
             einstellen(s.Viewer)
             .btnAnzeigen.PerformClick()
             Return .ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).OrderBy(Function(t) t).ToArray

@@ -135,7 +135,7 @@ Friend Module Listen
         Dim Zahl = Function(d As Double) d.ToString("0.0", Globalization.CultureInfo.InvariantCulture).PadLeft(5)
         z = Setze(z, 34 + a1, qrg.PadLeft(9))
         z = Setze(z, 43 + a1, status)
-        z = Setze(z, 61 + a1, laenge & breite & land.PadRight(3) & bl & hsl.ToString.PadLeft(5) & "050")
+        z = Setze(z, 61 + a1, laenge & breite & land.PadRight(3) & bl.PadRight(2) & hsl.ToString.PadLeft(5) & "050")
         z = Setze(z, 89 + a2, Zahl(erp) & Zahl(erp))
         z = Setze(z, 119 + a3, pol & "D")
         For w As Integer = 0 To 35
