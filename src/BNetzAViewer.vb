@@ -820,11 +820,11 @@ Public Class BNetzAViewer
     End Sub
 
     ''' <summary>
-    ''' Application.Exit still raises FormClosing, so the confirmation question applies here too.
+    ''' Closing the main form ends the program and raises FormClosing and FormClosed, so the confirmation question applies here too and the own location is saved.
     ''' </summary>
     Private Sub btnEnde_Click(sender As Object, e As EventArgs) Handles btnEnde.Click
         ' Anwendung beenden, wenn auf diesen Knopf geklickt wird.
-        Application.Exit()
+        Me.Close()
     End Sub
 
     Private Sub BNetzAViewer_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

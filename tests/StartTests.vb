@@ -34,7 +34,7 @@ Public Class StartTests
                            s.Viewer.Close()
                            Assert.True(s.Viewer.Visible)
                            s.Antworten.Enqueue(DialogResult.Yes)
-                           s.Viewer.Close()
+                           s.Viewer.btnEnde.PerformClick()
                            Assert.False(s.Viewer.Visible)
                            Assert.Equal({BNetzA_UKW.My.Resources.sBeendenFrage, BNetzA_UKW.My.Resources.sBeendenFrage}, s.Meldungen)
                        End Sub)
