@@ -69,11 +69,15 @@ Public Class LadenTests
                           (sDVB, {"26 ", "M1", "2", "64QAM   ", "4", "SFN-DVB".PadRight(20), "M5DVB "}, {"K", "M1", "M2", "M3", "M4", "SFN", "M5"}),
                           (sATV, {"E02", "A1", "B", "PAL ", "M4ANALOG", "5"}, {"K", "M1", "M2", "M3", "M4", "M5"})}
             Dim sDatei As String = Datei(fall.Item1)
-            Sitzung.Starte(Sub(s)
-                               s.Oeffne(sDatei)
-                               s.Viewer.btnAnzeigen.PerformClick()
-                               Assert.Equal(fall.Item2, fall.Item3.Select(Function(sp) s.Zelle(0, sp)))
-                           End Sub)
+            ' Alone, and compared with a list of the same kind whose one record has another key.
+            For Each sB In {Nothing, Datei(Satz(fall.Item1.Substring(0, 4), "Anders", "100.000", key:=2))}
+                Sitzung.Starte(Sub(s)
+                                   s.Oeffne(sDatei, sB)
+                                   If sB Is Nothing Then s.Viewer.btnAnzeigen.PerformClick()
+                                   Dim zeile As Integer = s.Viewer.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(s.Spalte("Key")).Text = "1").Index
+                                   Assert.Equal(fall.Item2, fall.Item3.Select(Function(sp) s.Zelle(zeile, sp)))
+                               End Sub)
+            Next
         Next
     End Sub
 
