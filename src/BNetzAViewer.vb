@@ -981,7 +981,7 @@ Public Class BNetzAViewer
     End Sub
 
     Private Sub ListView1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ListView1.KeyPress
-        If e.KeyChar.Equals(" "c) Then
+        If e.KeyChar.Equals(" "c) AndAlso ListView1.SelectedItems.Count > 0 Then
             'in die Google-Maps-Anzeige springen und Frequenz und ERP-Werte anzeigen ( Ein Druck auf die Leertaste)
             HoleDatensatz(ListView1.SelectedItems(0)).ZeigeGoogle()
         End If

@@ -154,6 +154,9 @@ Public Class AnzeigeTests
                            Assert.IsType(Of ComponentModel.Win32Exception)(ex.InnerException)
                            ex = Assert.Throws(Of Reflection.TargetInvocationException)(Sub() Sitzung.Ausloesen(s.Viewer.ListView1, "OnKeyPress", New KeyPressEventArgs(" "c)))
                            Assert.IsType(Of ComponentModel.Win32Exception)(ex.InnerException)
+                           ' With no row selected, the space key has nothing to show.
+                           s.Viewer.btnLeeren.PerformClick()
+                           Sitzung.Ausloesen(s.Viewer.ListView1, "OnKeyPress", New KeyPressEventArgs(" "c))
                        End Sub)
     End Sub
 
