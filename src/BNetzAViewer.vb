@@ -303,7 +303,7 @@ Public Class BNetzAViewer
 
         'Sind Daten vorhanden ?
         If sZeile IsNot Nothing Then
-            Select Case sZeile.Substring(0, 4)
+            Select Case sZeile.PadRight(4).Substring(0, 4)
                 Case m_sUKW
                     m_iTyp = enmTypen.UKW
                 Case m_sDAB
@@ -539,6 +539,7 @@ Public Class BNetzAViewer
         Else
             oWriter.Close()
             MessageBox.Show(My.Resources.sDateiLeer, My.Resources.sTitelHinweis, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
         End If
 
         ' All failed lines are shown in one message after reading, not one message per line.
@@ -546,8 +547,8 @@ Public Class BNetzAViewer
             Dim sAlleFehler As String = String.Join(Environment.NewLine, m_Fehlerzeilen)
             MessageBox.Show(My.Resources.sZeilenfehler & Environment.NewLine & sAlleFehler, My.Resources.sTitelFehler, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
-        ' Line errors do not make the load fail. Only an unknown header or mismatched formats
-        ' return False.
+        ' Line errors do not make the load fail. Only an empty file, an unknown header or
+        ' mismatched formats return False.
         Return True
 
     End Function
