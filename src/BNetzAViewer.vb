@@ -177,24 +177,24 @@ Public Class BNetzAViewer
 
     Private Sub VergleichAnzeigen()
         Dim bKeineKoordinaten As Boolean
-        Dim dWienerBreite, dWienerLaenge As Double
-        StandortBerechnen(dWienerLaenge, dWienerBreite, bKeineKoordinaten)
+        Dim dEigeneBreite, dEigeneLaenge As Double
+        StandortBerechnen(dEigeneLaenge, dEigeneBreite, bKeineKoordinaten)
 
         ListView1.BeginUpdate()                             'Zeichnen der ListView wegschalten
         ' The sorter is removed first, so adding each item does not trigger a sort.
         ListView1.ListViewItemSorter = Nothing              'evtl. vorhandene Sortierung aufheben
         ListView1.Sorting = System.Windows.Forms.SortOrder.None
         For Each ds As UKW_Datensatz In m_dicAendAlt        'alt geänderte Datensätze anzeigen
-            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dWienerBreite, dWienerLaenge, True, enmAenderung.AltGeaendert)
+            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dEigeneBreite, dEigeneLaenge, True, enmAenderung.AltGeaendert)
         Next
         For Each ds As UKW_Datensatz In m_dicAendNeu        'neu geänderte Datensätze anzeigen
-            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dWienerBreite, dWienerLaenge, True, enmAenderung.NeuGeaendert)
+            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dEigeneBreite, dEigeneLaenge, True, enmAenderung.NeuGeaendert)
         Next
         For Each ds As UKW_Datensatz In m_dicNeu           'neue Datensätze anzeigen
-            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dWienerBreite, dWienerLaenge, True, enmAenderung.Neueintrag)
+            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dEigeneBreite, dEigeneLaenge, True, enmAenderung.Neueintrag)
         Next
         For Each ds As UKW_Datensatz In m_dicWeg           'weggefallene Datensätze anzeigen
-            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dWienerBreite, dWienerLaenge, True, enmAenderung.WegEintrag)
+            ds.AnzeigenOhneVergleich(m_iTyp, bKeineKoordinaten, dEigeneBreite, dEigeneLaenge, True, enmAenderung.WegEintrag)
         Next
 
         ListView1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize) 'Breiten der Spalten anpassen
