@@ -295,8 +295,8 @@ Public Class BNetzAViewer
         Dim bDatumNeuVerschieden As Boolean         'Unterschiede der Daten der weiteren Datei
         ' The file is read twice: once to count lines for the progress bar maximum, then again to
         ' parse.
-        Dim oWriter As New StreamReader(sDatei)   ' die angegebene CSV-Datei öffnen.
-        Dim sZeile As String = oWriter.ReadLine   'die erste Zeile einlesen
+        Dim oReader As New StreamReader(sDatei)   ' die angegebene CSV-Datei öffnen.
+        Dim sZeile As String = oReader.ReadLine   'die erste Zeile einlesen
 
         'Falls Fehlerzeilen auftauchen, erst am Ende eine Messagebox damit anzeigen
         m_Fehlerzeilen = New List(Of String)
@@ -314,7 +314,7 @@ Public Class BNetzAViewer
                     m_iTyp = enmTypen.ATV
                 Case Else
                     MessageBox.Show(My.Resources.sFalschesFormat, My.Resources.sTitelFehler, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    oWriter.Close()
+                    oReader.Close()
                     Return False
             End Select
 
@@ -322,7 +322,7 @@ Public Class BNetzAViewer
             If bAltesDictionary = False AndAlso iTypBisher <> enmTypen.Nichts AndAlso m_iTyp <> iTypBisher Then
                 MessageBox.Show("Formate passen nicht zusammen!", My.Resources.sTitelFehler, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 m_iTyp = enmTypen.Nichts
-                oWriter.Close()
+                oReader.Close()
                 Return False
             End If
 
@@ -332,10 +332,10 @@ Public Class BNetzAViewer
 
             ' In VB, comparing a String with = to Nothing is also True for "". So an empty line
             ' ends counting and parsing just like end of file, and later lines are ignored.
-            Do Until oWriter.ReadLine = Nothing
+            Do Until oReader.ReadLine = Nothing
                 iMaxZeilen += 1
             Loop
-            oWriter.Close()                 'Reader schließen
+            oReader.Close()                 'Reader schließen
             If bAltesDictionary Then        'alte Tabelle aufbauen
                 dicDatensaetze = New Dictionary(Of Integer, UKW_Datensatz)      'alte Tabelle initialisieren
                 ToolStripStatusLabel1.Text = sDatei                             'Dateiname in der StatusStrip eintragen (anfangs neu setzen)
@@ -348,7 +348,7 @@ Public Class BNetzAViewer
                 End If
             End If
 
-            oWriter = New StreamReader(sDatei)  'Die CSV-Datei erneut öffnen.
+            oReader = New StreamReader(sDatei)  'Die CSV-Datei erneut öffnen.
 
             tbStandort.Text = m_sStandortfilter 'Standortfilter ist leer
             tbMaxDistanz.Text = String.Empty    'Alle Standorte anzeigen
@@ -414,7 +414,7 @@ Public Class BNetzAViewer
 
             ' The header line is read again and passed to the record constructor like every other
             ' line. So iZaehler matches the line numbers of the file in error messages.
-            sZeile = oWriter.ReadLine       'die erste Zeile erneut einlesen
+            sZeile = oReader.ReadLine       'die erste Zeile erneut einlesen
             Do Until sZeile = Nothing       'Datensätze einlesen und in die dic_Datensaetze eintragen
                 iZaehler += 1               'wird noch für die Meldung von Fehlerzeilen gebraucht
                 Try
@@ -482,9 +482,9 @@ Public Class BNetzAViewer
                         m_Fehlerzeilen.Add("Zeile " & iZaehler & ": kein Inhalt")
                     End If
                 End Try
-                sZeile = oWriter.ReadLine
+                sZeile = oReader.ReadLine
             Loop
-            oWriter.Close()                 'Reader schließen
+            oReader.Close()                 'Reader schließen
 
             ProgressBar1.Visible = False
 
@@ -537,7 +537,7 @@ Public Class BNetzAViewer
                 End If
             End If
         Else
-            oWriter.Close()
+            oReader.Close()
             MessageBox.Show(My.Resources.sDateiLeer, My.Resources.sTitelHinweis, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return False
         End If
