@@ -77,7 +77,7 @@ Public Class BNetzAViewer
 
 #Region "Form- und Steuerelementenereignisse"
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub BNetzAViewer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' A stored value may not be readable as text, so both fields then fall back to the
         ' defaults.
         Try 'falls die gespeicherten Einstellungen malade sind (reinhacken des Wertes durch den User)
@@ -837,10 +837,10 @@ Public Class BNetzAViewer
         End If
     End Sub
 
-    Private Sub Form1_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub BNetzAViewer_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
         Try
-            ' The raw text is saved even if it cannot be parsed. Form1_Load falls back to defaults
-            ' only when a value is empty or cannot be read.
+            ' The raw text is saved even if it cannot be parsed. BNetzAViewer_Load falls back to
+            ' defaults only when a value is empty or cannot be read.
             My.Settings.Eigene_Breite = tbEigeneBreite.Text   'Die Koordinaten vom Programmende werden gespeichert
             My.Settings.Eigene_Laenge = tbEigeneLaenge.Text
 
@@ -849,7 +849,7 @@ Public Class BNetzAViewer
         End Try
     End Sub
 
-    Private Sub Form1_SizeChanged(sender As Object, e As EventArgs) Handles MyBase.SizeChanged       'Änderung der Form-Größe
+    Private Sub BNetzAViewer_SizeChanged(sender As Object, e As EventArgs) Handles MyBase.SizeChanged       'Änderung der Form-Größe
         ' Below 1200 px the frequency controls move to a second row, and the list starts at 99
         ' instead of 70.
         If Me.Width < 1200 Then 'wenn die Form kleiner als 1200 px ist, wird die 2. Zeile mit Parameter eingerückt
