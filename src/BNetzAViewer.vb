@@ -821,7 +821,8 @@ Public Class BNetzAViewer
     End Sub
 
     ''' <summary>
-    ''' Closing the main form ends the program and raises FormClosing and FormClosed, so the confirmation question applies here too and the own location is saved.
+    ''' Closing the main form ends the program and raises FormClosing and FormClosed, so the
+    ''' confirmation question applies here too and the own location is saved.
     ''' </summary>
     Private Sub btnEnde_Click(sender As Object, e As EventArgs) Handles btnEnde.Click
         ' Anwendung beenden, wenn auf diesen Knopf geklickt wird.
